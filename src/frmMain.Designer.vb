@@ -30,7 +30,7 @@ Partial Class frmMain
         Me.lblAnzahlVerbindungen = New System.Windows.Forms.Label()
         Me.lblAnzahlRelayedTickets = New System.Windows.Forms.Label()
         Me.Label4 = New System.Windows.Forms.Label()
-        Me.lblAnzahlSentTicktes = New System.Windows.Forms.Label()
+        Me.lblAnzahlSentTickets = New System.Windows.Forms.Label()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.picLogo = New System.Windows.Forms.PictureBox()
         Me.nfiIcon = New System.Windows.Forms.NotifyIcon(Me.components)
@@ -92,14 +92,14 @@ Partial Class frmMain
         Me.Label4.TabIndex = 4
         Me.Label4.Text = "Anzahl Tickets in:"
         '
-        'lblAnzahlSentTicktes
+        'lblAnzahlSentTickets
         '
-        Me.lblAnzahlSentTicktes.AutoSize = True
-        Me.lblAnzahlSentTicktes.Location = New System.Drawing.Point(180, 207)
-        Me.lblAnzahlSentTicktes.Name = "lblAnzahlSentTicktes"
-        Me.lblAnzahlSentTicktes.Size = New System.Drawing.Size(15, 16)
-        Me.lblAnzahlSentTicktes.TabIndex = 7
-        Me.lblAnzahlSentTicktes.Text = "0"
+        Me.lblAnzahlSentTickets.AutoSize = True
+        Me.lblAnzahlSentTickets.Location = New System.Drawing.Point(180, 207)
+        Me.lblAnzahlSentTickets.Name = "lblAnzahlSentTickets"
+        Me.lblAnzahlSentTickets.Size = New System.Drawing.Size(15, 16)
+        Me.lblAnzahlSentTickets.TabIndex = 7
+        Me.lblAnzahlSentTickets.Text = "0"
         '
         'Label5
         '
@@ -141,7 +141,7 @@ Partial Class frmMain
         Me.ClientSize = New System.Drawing.Size(217, 278)
         Me.Controls.Add(Me.btnTray)
         Me.Controls.Add(Me.picLogo)
-        Me.Controls.Add(Me.lblAnzahlSentTicktes)
+        Me.Controls.Add(Me.lblAnzahlSentTickets)
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.lblAnzahlRelayedTickets)
         Me.Controls.Add(Me.Label4)
@@ -167,7 +167,7 @@ Partial Class frmMain
     Friend WithEvents lblAnzahlVerbindungen As System.Windows.Forms.Label
     Friend WithEvents lblAnzahlRelayedTickets As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents lblAnzahlSentTicktes As System.Windows.Forms.Label
+    Friend WithEvents lblAnzahlSentTickets As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents picLogo As System.Windows.Forms.PictureBox
     Friend WithEvents nfiIcon As System.Windows.Forms.NotifyIcon

@@ -30,7 +30,7 @@ Public Class frmMain
     End Sub
 
     Private Sub anzahlGesendeterTicketsChanged(ByVal uAnzahl As UInteger) Handles uts.TicketSent
-        lblAnzahlSentTicktes.Text = uAnzahl.ToString
+        lblAnzahlSentTickets.Text = uAnzahl.ToString
     End Sub
 #End Region
 

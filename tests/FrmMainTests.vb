@@ -56,7 +56,7 @@ Public Class FrmMainTests
     ''' connections, IDs, tickets in and tickets out, or ten seconds pass.
     ''' </summary>
     Private Shared Sub assertCounts(ByVal form As frmMain, ByVal expected As String)
-        Dim shown As Func(Of String) = Function() String.Join(" ", form.lblAnzahlVerbindungen.Text, form.lblAnzahlIDs.Text, form.lblAnzahlRelayedTickets.Text, form.lblAnzahlSentTicktes.Text)
+        Dim shown As Func(Of String) = Function() String.Join(" ", form.lblAnzahlVerbindungen.Text, form.lblAnzahlIDs.Text, form.lblAnzahlRelayedTickets.Text, form.lblAnzahlSentTickets.Text)
         Dim deadline As Date = Date.Now.AddSeconds(10)
         Do Until shown() = expected OrElse Date.Now > deadline
             Application.DoEvents()
