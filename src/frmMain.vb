@@ -3,13 +3,13 @@ Imports UniversalTicket
 Public Class frmMain
     Private WithEvents uts As New UTicketServer(78, 77, "<SERVER_PASSWORD>", Me)
 #Region "Applikationslogik"
-    Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmMain_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Only closing stops the server; hiding the window to the notification area leaves it
         ' running.
         uts.shutdown()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The server is started only once the form loads, after its labels exist.
         uts.start()
     End Sub
